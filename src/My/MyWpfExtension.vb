@@ -1,0 +1,116 @@
+Namespace My
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute()>  _
+    Friend Module MyWpfExtension
+        ''' <summary>
+        ''' Each provider hands out one instance per thread, created on that thread's first request.
+        ''' </summary>
+        Private s_Computer As New ThreadSafeObjectProvider(Of Global.Microsoft.VisualBasic.Devices.Computer)
+        Private s_User As New ThreadSafeObjectProvider(Of Global.Microsoft.VisualBasic.ApplicationServices.User)
+        Private s_Windows As New ThreadSafeObjectProvider(Of MyWindows)
+        Private s_Log As New ThreadSafeObjectProvider(Of Global.Microsoft.VisualBasic.Logging.Log)
+
+        Friend ReadOnly Property Application() As Global.SOUL3_Installer.Application
+            Get
+                ' Returns Nothing when no WPF Application is running. It throws
+                ' InvalidCastException if the running Application is not this project's type.
+                Return CType(Global.System.Windows.Application.Current, Global.SOUL3_Installer.Application)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Computer() As Global.Microsoft.VisualBasic.Devices.Computer
+            Get
+                Return s_Computer.GetInstance()
+            End Get
+        End Property
+
+        Friend ReadOnly Property User() As Global.Microsoft.VisualBasic.ApplicationServices.User
+            Get
+                Return s_User.GetInstance()
+            End Get
+        End Property
+
+        Friend ReadOnly Property Log() As Global.Microsoft.VisualBasic.Logging.Log
+            Get
+                Return s_Log.GetInstance()
+            End Get
+        End Property
+
+        Friend ReadOnly Property Windows() As MyWindows
+            <Global.System.Diagnostics.DebuggerHidden()>  _
+            Get
+                Return s_Windows.GetInstance()
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' MyGroupCollection makes the compiler generate a My.Windows property for each
+        ''' Window-derived type. Those properties route through Create__Instance__ and
+        ''' Dispose__Instance__.
+        ''' </summary>
+        <Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never),  _
+         Global.Microsoft.VisualBasic.MyGroupCollection("System.Windows.Window", "Create__Instance__", "Dispose__Instance__", "My.MyWpfExtenstionModule.Windows")>  _
+        Friend NotInheritable Class MyWindows
+
+            ''' <summary>
+            ''' ThreadStatic gives each thread its own record of window types under construction.
+            ''' </summary>
+            <Global.System.ThreadStatic()>  _
+            Private Shared s_WindowBeingCreated As Global.System.Collections.Hashtable
+
+            <Global.System.Diagnostics.DebuggerHidden()>  _
+            Private Shared Function Create__Instance__(Of T As {New, Global.System.Windows.Window})(ByVal Instance As T) As T
+                ' A new window is built only when the backing field is empty. Otherwise the
+                ' existing default instance is returned.
+                If Instance Is Nothing Then
+                    If s_WindowBeingCreated IsNot Nothing Then
+                        ' Stops a window's constructor from reading its own My.Windows property,
+                        ' which would otherwise recurse into construction again.
+                        If s_WindowBeingCreated.ContainsKey(GetType(T)) Then
+                            Throw New Global.System.InvalidOperationException("The window cannot be accessed via My.Windows from the Window constructor.")
+                        End If
+                    Else
+                        s_WindowBeingCreated = New Global.System.Collections.Hashtable()
+                    End If
+                    s_WindowBeingCreated.Add(GetType(T), Nothing)
+                    Return New T()
+                Else
+                    Return Instance
+                End If
+            End Function
+
+            <Global.System.Diagnostics.DebuggerHidden()>  _
+            Private Sub Dispose__Instance__(Of T As Global.System.Windows.Window)(ByRef instance As T)
+                ' Only clears the reference and does not close the window. The next access through
+                ' My.Windows builds a new one.
+                instance = Nothing
+            End Sub
+
+            <Global.System.Diagnostics.DebuggerHidden(),  _
+             Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)>  _
+            Public Sub New()
+                MyBase.New()
+            End Sub
+
+            <Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)>  _
+            Public Overrides Function Equals(ByVal o As Object) As Boolean
+                Return MyBase.Equals(o)
+            End Function
+
+            <Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)>  _
+            Public Overrides Function GetHashCode() As Integer
+                Return MyBase.GetHashCode()
+            End Function
+
+            <Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)>  _
+            Friend Overloads Function [GetType]() As Global.System.Type
+                Return GetType(MyWindows)
+            End Function
+
+            <Global.System.ComponentModel.EditorBrowsable(Global.System.ComponentModel.EditorBrowsableState.Never)>  _
+            Public Overrides Function ToString() As String
+                Return MyBase.ToString()
+            End Function
+        End Class
+    End Module
+End Namespace
