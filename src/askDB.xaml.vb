@@ -53,6 +53,7 @@ Public Class askDB
             Dim destFile As String = tempPath + "\dbs.sql"
             ' Work on a temp copy so the bundled script keeps its [SOUL30] placeholder.
             ' Overwriting allows repeated attempts.
+            Directory.CreateDirectory(tempPath)
             File.Copy(SourceFile, destFile, True)
             Dim text As String = My.Computer.FileSystem.ReadAllText(tempPath + "\dbs.sql").Replace("[SOUL30]", squareBSOUL30)
             My.Computer.FileSystem.WriteAllText(tempPath + "\dbs.sql", text, False)
@@ -78,9 +79,10 @@ Public Class askDB
                 End Using
                 ' The script runs only when no database row matched the name.
                 If count = 0 Then
-                    runSqlScriptFile(tempPath + "\dbs.sql", "Server=" & txtServerg.Text & ";" & "User Id=" & txtUsernameg.Text & ";" & "Password=" & txtPasswordg.Password.ToString & ";")
-                    MessageBox.Show("Database created")
-                    dbCreated = True
+                    If runSqlScriptFile(tempPath + "\dbs.sql", "Server=" & txtServerg.Text & ";" & "User Id=" & txtUsernameg.Text & ";" & "Password=" & txtPasswordg.Password.ToString & ";") Then
+                        MessageBox.Show("Database created")
+                        dbCreated = True
+                    End If
 
                 Else
                     MessageBox.Show("Database with same name exist")
