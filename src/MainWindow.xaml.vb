@@ -266,9 +266,9 @@ including your laptop, desktop, or on computers within your organization."
 
     Sub doPostChecks()
 
-        ' With /s the chg.reg import runs without a prompt. Process.Start does not wait, so the
-        ' service restart below can begin before the import ends.
-        Process.Start("regedit.exe", "/s" + " chg.reg")
+        ' With /s the chg.reg import runs without a prompt. The service restart below waits for
+        ' the import to end.
+        Process.Start("regedit.exe", "/s" + " chg.reg").WaitForExit()
         Dim ServiceController1 As New ServiceController("MSSQLSERVER")
 
         Try
