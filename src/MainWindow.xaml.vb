@@ -231,12 +231,6 @@ including your laptop, desktop, or on computers within your organization."
                 doPostChecks()
                 cbDBE.IsChecked = False
 
-            Else
-
-                Dim f = New Finish
-                f.Show()
-                Me.Close()
-
             End If
 
         End If
