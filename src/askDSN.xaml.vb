@@ -49,7 +49,7 @@ Public Class askDSN
                 MsgBox("DSN Created")
                 ' Keep the key order DSN, UID, PWD, DATABASE, because FillDSN reads each value up
                 ' to the next key's marker.
-                cnString = "DSN=" & txtDSNg.Text & ";UID=" & username & ";PWD=" & password & ";DATABASE=" & txtDBNameg.SelectedValue.ToString & ";"
+                cnString = "DSN=" & txtDSN & ";UID=" & username & ";PWD=" & password & ";DATABASE=" & txtDBName & ";"
                 SaveSetting("SOUL", "Connection String", "ConnectionString", cnString)
                 ' Finish reads this flag to decide whether to offer DSN creation.
                 sharedProps.dsnCreated = True
