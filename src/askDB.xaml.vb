@@ -23,7 +23,7 @@ Public Class askDB
             Dim SoulConnStr As String = GetSetting("SOUL", "Connection String", "ConnectionString", "")
             If Not String.IsNullOrEmpty(SoulConnStr) Then
                 txtUsernameg.Text = extractConn(SoulConnStr, "UID=", ";PWD")
-                txtPasswordg.Password = extractConn(SoulConnStr, "PWD=", ";DAT")
+                txtPasswordg.Password = Kryptography.EncDecPassword.Decode(extractConn(SoulConnStr, "PWD=", ";DAT"))
 
             End If
             txtServerg.Text = Environment.MachineName

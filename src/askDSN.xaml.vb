@@ -48,8 +48,8 @@ Public Class askDSN
             If CBool(RetCode) Then
                 MsgBox("DSN Created")
                 ' Keep the key order DSN, UID, PWD, DATABASE, because FillDSN reads each value up
-                ' to the next key's marker.
-                cnString = "DSN=" & txtDSN & ";UID=" & username & ";PWD=" & password & ";DATABASE=" & txtDBName & ";"
+                ' to the next key's marker. The password is saved encoded; its readers decode it.
+                cnString = "DSN=" & txtDSN & ";UID=" & username & ";PWD=" & Kryptography.EncDecPassword.Encode(If(password, "")) & ";DATABASE=" & txtDBName & ";"
                 SaveSetting("SOUL", "Connection String", "ConnectionString", cnString)
                 ' Finish reads this flag to decide whether to offer DSN creation.
                 sharedProps.dsnCreated = True
@@ -141,7 +141,7 @@ Public Class askDSN
             If (Not String.IsNullOrEmpty(src)) Then
                 txtDSNg.Text = extractConn(src, "DSN=", ";UID")
                 txtUsernameg.Text = extractConn(src, "UID=", ";PWD")
-                txtPasswordg.Password = extractConn(src, "PWD=", ";DAT")
+                txtPasswordg.Password = Kryptography.EncDecPassword.Decode(extractConn(src, "PWD=", ";DAT"))
                 ' Leaving the server box then runs getDB with the restored credentials.
                 txtServerg.Focus()
             End If
