@@ -167,10 +167,12 @@ including your laptop, desktop, or on computers within your organization."
             sw.Write("")
 
             ' Netframework setup call. Note: is line that runs setup is inside a if condition banaya hai jo ki ye check kare ki cbnf checked hai ya nahi.
-            If cbnf.IsChecked Then sw.WriteLine("start /wait " & temp & "\NF452\nf45setup.exe")
+            ' The temp path can hold a space, so it is quoted. start takes its first quoted argument
+            ' as the window title, so an empty title ("") comes before it.
+            If cbnf.IsChecked Then sw.WriteLine("start """" /wait " & Chr(&H22) & temp & "\NF452\nf45setup.exe" & Chr(&H22))
 
             'MExpression setup call
-            If cbmee.IsChecked Then sw.WriteLine("start /wait " & temp & "\MEE40\mee40.exe")
+            If cbmee.IsChecked Then sw.WriteLine("start """" /wait " & Chr(&H22) & temp & "\MEE40\mee40.exe" & Chr(&H22))
 
 
             'Demo Version Setup Call..Note: font c:\windows\fonts me copy kiye bina bhi chalega par wo counter ab kiye hue handiwork ko waha print nahi kar payega.
@@ -187,7 +189,7 @@ including your laptop, desktop, or on computers within your organization."
                 Next
 
                 ' If fonts setup me nahi hai to nahi to copy kar do
-                If Not fExists Then sw.WriteLine("WScript.exe " & temp & "\client\fonts.vbs")
+                If Not fExists Then sw.WriteLine("WScript.exe " & Chr(&H22) & temp & "\client\fonts.vbs" & Chr(&H22))
 
             End If
 
@@ -282,9 +284,11 @@ including your laptop, desktop, or on computers within your organization."
                 ' There is no timeout here, so this blocks until the service reports Stopped.
                 ServiceController1.WaitForStatus(ServiceControllerStatus.Stopped)
                 Try
-                    ' A failed start is ignored, and the success message is still shown.
+                    ' A failed start shows a warning in place of the success message.
                     ServiceController1.Start()
                 Catch ex As Exception
+                    MessageBox.Show("SQL Server 2014 installed, but MSSQLSERVER failed to start. " & ex.Message, "SOUL3 Installer", MessageBoxButton.OK, MessageBoxImage.Warning)
+                    Exit Sub
                 End Try
             End If
             MessageBox.Show("SQL Server 2014 installed Successfully", "SOUL3 Installer", MessageBoxButton.OK, MessageBoxImage.Information)
