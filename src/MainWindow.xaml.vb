@@ -51,24 +51,23 @@ including your laptop, desktop, or on computers within your organization."
     Private Sub checkInstallations()
         ' soul3 installer check karo agar install hai to chup ja
 
-        Dim releaseytes As String = Get45PlusFromRegistry()
+        Dim releaseVersion As String = Get45PlusFromRegistry()
         ' An empty result means the Release value is missing. Environment.Version then shows the
         ' CLR version, which is 4.0.x for every 4.x framework.
-        If releaseytes = "" Then
+        If releaseVersion = "" Then
             If Not String.IsNullOrEmpty(Environment.Version.ToString()) Then
                 tbnfver.Text = "(" & Environment.Version.ToString + ")"
             End If
         Else
-            tbnfver.Text = releaseytes
+            tbnfver.Text = releaseVersion
         End If
 
         ' A fixed path is checked. An existing install is unchecked and locked, so its line is
         ' left out of the batch.
         If Directory.Exists("C:\Program Files (x86)\DORLALIX\SOUL3 Demo") Then
-            cbCient.IsChecked = False
-            ' The string "false" is converted to Boolean False.
-            cbCient.IsHitTestVisible = "false"
-            cbCient.Foreground = New SolidColorBrush(Colors.Gray)
+            cbClient.IsChecked = False
+            cbClient.IsHitTestVisible = False
+            cbClient.Foreground = New SolidColorBrush(Colors.Gray)
         End If
 
 
@@ -177,7 +176,7 @@ including your laptop, desktop, or on computers within your organization."
 
             'Demo Version Setup Call..Note: font c:\windows\fonts me copy kiye bina bhi chalega par wo counter ab kiye hue handiwork ko waha print nahi kar payega.
             ' Kyunki jarurat ke fonts nahi hai uske system me. ALso DirectoryNotFound error aata hai dependency(fonts folder) na milne ki wajah se. Hence font files ko sudo copy karne kyaa code alag se likha.
-            If cbCient.IsChecked Then
+            If cbClient.IsChecked Then
 
                 ' The path is wrapped in quote characters (Chr(&H22)) because the file name "SOUL3
                 ' Demo.msi" contains a space.
@@ -374,7 +373,7 @@ including your laptop, desktop, or on computers within your organization."
 
     End Sub
 
-    Private Sub cbCient_Click(sender As Object, e As RoutedEventArgs) Handles cbCient.Click
+    Private Sub cbClient_Click(sender As Object, e As RoutedEventArgs) Handles cbClient.Click
 
     End Sub
 
