@@ -46,7 +46,7 @@ Module Kryptography
             ' Use [Password] to create the encryption key
             Dim KeyBytes As Byte()
             ' Convert $KeySize to bytes
-            KeyBytes = Password.GetBytes(CInt((KeySize / 8)))
+            KeyBytes = Password.GetBytes(CInt(KeySize / 8))
 
             ' Create a new instance of a .NET RijndaelManaged cipher object
             Dim SymmetricKey As New RijndaelManaged
@@ -122,26 +122,26 @@ Module Kryptography
             ' Use [Password] to create the encryption key
             Dim KeyBytes As Byte()
             ' Convert $KeySize to bytes
-            KeyBytes = Password.GetBytes(CInt((KeySize / 8)))
+            KeyBytes = Password.GetBytes(CInt(KeySize / 8))
 
             ' Create a new instance of a .NET RijndaelManaged cipher object
             Dim SymmetricKey As New RijndaelManaged
             SymmetricKey.Mode = CipherMode.CBC
 
             ' Generate Decryptor based on Key bytes and Initial Vector (IV)
-            Dim Encryptor As ICryptoTransform
-            Encryptor = SymmetricKey.CreateDecryptor(KeyBytes, InitialVectorBytes)
+            Dim Decryptor As ICryptoTransform
+            Decryptor = SymmetricKey.CreateDecryptor(KeyBytes, InitialVectorBytes)
 
             ' Define memory stream which holds the encrypted data
             Dim MemStream As New MemoryStream(CipherTextBytes)
 
             ' Define cryptographic stream which reads decrypted data from the memory stream
-            Dim CryptoStream As New CryptoStream(MemStream, Encryptor, CryptoStreamMode.Read)
+            Dim CryptoStream As New CryptoStream(MemStream, Decryptor, CryptoStreamMode.Read)
 
             ' Decrypted data is always shorter than the encrypted data
             ' Providing encrypted data length to hold decrypted data as well.
             Dim DecryptedData As Byte()
-            ReDim DecryptedData(CInt(CipherTextBytes.Length))
+            ReDim DecryptedData(CipherTextBytes.Length)
 
             ' Decrypt data into the byte array
             ' As you don't know the length of the decrypted data, you must depend on the return value of Read to determine it
