@@ -44,7 +44,7 @@ Public Class askDB
     Private Sub button1_Click(sender As Object, e As RoutedEventArgs)
         If Not String.IsNullOrEmpty(txtPasswordg.Password) And Not String.IsNullOrEmpty(txtServerg.Text) And Not String.IsNullOrEmpty(txtUsernameg.Text) And Not String.IsNullOrEmpty(txtDBNameg.Text) Then
             Dim SOUL30 As String
-            SOUL30 = txtDBNameg.Text.ToString
+            SOUL30 = txtDBNameg.Text
             ' Bracket-quote the name and double any "]" so it can be substituted as a T-SQL
             ' identifier. For example, a]b becomes [a]]b].
             Dim squareBSOUL30 As String = "[" + SOUL30.Replace("]", "]]") + "]"
@@ -59,7 +59,7 @@ Public Class askDB
             My.Computer.FileSystem.WriteAllText(tempPath + "\dbs.sql", text, False)
 
             Dim connectionString As String
-            connectionString = "Server=" & txtServerg.Text & ";" & "User Id=" & txtUsernameg.Text & ";" & "Password=" & txtPasswordg.Password.ToString & ";"
+            connectionString = "Server=" & txtServerg.Text & ";" & "User Id=" & txtUsernameg.Text & ";" & "Password=" & txtPasswordg.Password & ";"
             Dim count As Integer = 0
             Try
 
@@ -79,7 +79,7 @@ Public Class askDB
                 End Using
                 ' The script runs only when no database row matched the name.
                 If count = 0 Then
-                    If runSqlScriptFile(tempPath + "\dbs.sql", "Server=" & txtServerg.Text & ";" & "User Id=" & txtUsernameg.Text & ";" & "Password=" & txtPasswordg.Password.ToString & ";") Then
+                    If runSqlScriptFile(tempPath + "\dbs.sql", "Server=" & txtServerg.Text & ";" & "User Id=" & txtUsernameg.Text & ";" & "Password=" & txtPasswordg.Password & ";") Then
                         MessageBox.Show("Database created")
                         dbCreated = True
                     End If
